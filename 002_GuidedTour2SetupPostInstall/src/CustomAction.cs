@@ -66,7 +66,7 @@ namespace GuidedTour2.Setup.PostInstall
         // start ie to show the readme file
         ProcessStartInfo psieStartInfo = new ProcessStartInfo();
         psieStartInfo.FileName = ieDir + "iexplore.exe";
-        psieStartInfo.Arguments = readme + "read_me_get_started.htm";
+        psieStartInfo.Arguments = "\"" + readme + "read_me_get_started.htm\"";
         psieStartInfo.UseShellExecute = true;
         Process psieprocess = Process.Start(psieStartInfo);
 
