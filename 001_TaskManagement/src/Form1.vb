@@ -24,6 +24,7 @@ Public Class Form1
 
         ' Modal, so the main window is blocked until the About box closes.
         frmAbout.ShowDialog()
+        frmAbout.Dispose()
 
     End Sub
 End Class

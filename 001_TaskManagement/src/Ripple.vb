@@ -105,7 +105,9 @@ Public Class Ripple
                         Dim gbWidth As Single = 0.03F * .rad
                         Dim gbRect As New RectangleF(.loc.X - .rad, CSng(.loc.Y - (.rad / 4)), .rad * 2, CSng(.rad / 2))
 
-                        g.DrawEllipse(New Pen(gbColor, gbWidth), gbRect.X, gbRect.Y, gbRect.Width, gbRect.Height)
+                        Using gbPen As New Pen(gbColor, gbWidth)
+                            g.DrawEllipse(gbPen, gbRect.X, gbRect.Y, gbRect.Width, gbRect.Height)
+                        End Using
 
                         .rad += 10
 

@@ -41,12 +41,14 @@ Public Class FormsTests
     Public Sub HelpAboutShowsTheAboutDialogModally()
         Dim shown As About = Nothing
         Dim modal As Boolean
+        Dim controls As Control() = Nothing
         Using main As New Form1, closer As New Timer With {.Interval = 200}
             AddHandler closer.Tick, Sub()
                                         shown = Application.OpenForms.OfType(Of About)().FirstOrDefault()
                                         If shown Is Nothing Then Return
                                         closer.Stop()
                                         modal = shown.Modal
+                                        controls = shown.Controls.Cast(Of Control)().ToArray()
                                         shown.Close()
                                     End Sub
             main.Show()
@@ -55,7 +57,7 @@ Public Class FormsTests
         End Using
         Assert.True(modal)
         Assert.Equal("About Task Management", shown.Text)
-        Dim ripple As Ripple = Assert.IsType(Of Ripple)(Assert.Single(shown.Controls))
+        Dim ripple As Ripple = Assert.IsType(Of Ripple)(Assert.Single(controls))
         Assert.Equal(DockStyle.Fill, ripple.Dock)
     End Sub
 

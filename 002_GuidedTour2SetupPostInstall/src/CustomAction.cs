@@ -82,6 +82,10 @@ namespace GuidedTour2.Setup.PostInstall
         cacls1.RedirectStandardOutput = true;
         cacls1.RedirectStandardError = true;
         Process process1 = Process.Start(cacls1);
+        process1.BeginOutputReadLine();
+        process1.BeginErrorReadLine();
+        process1.WaitForExit();
+        process1.Close();
 
         // set up access database file permission
         ProcessStartInfo cacls2 = new ProcessStartInfo();
@@ -92,6 +96,10 @@ namespace GuidedTour2.Setup.PostInstall
         cacls2.RedirectStandardOutput = true;
         cacls2.RedirectStandardError = true;
         Process process2 = Process.Start(cacls2);
+        process2.BeginOutputReadLine();
+        process2.BeginErrorReadLine();
+        process2.WaitForExit();
+        process2.Close();
 
         // set up event log
         if (CreateEventSource())

@@ -39,7 +39,7 @@ namespace GuidedTour2.Setup.PostInstall.Tests
       new EventLog("Application").Entries.Cast<EventLogEntry>()
         .Where(e => e.Source == CustomAction.EVENT_LOG_SOURCE).Select(e => e.Message.Trim()).ToArray();
 
-    // The custom action starts the browser and cacls.exe without waiting for them.
+    // The custom action starts the browser without waiting for it.
     static bool Eventually(Func<bool> done)
     {
       for (int i = 0; i < 100 && !done(); i++) Thread.Sleep(100);
