@@ -63,7 +63,7 @@ namespace GuidedTour2.Setup.PostInstall.Tests
       Assert.True(Eventually(() => File.Exists(log)));
       Assert.Equal(programFiles + "\\Visual Basic .NET Guided Tour\\setup\\read_me_get_started.htm", File.ReadAllText(log).Trim());
       foreach (string granted in new[] { "projects/taskmanagement/database", "projects/taskmanagement/database/tasks.mdb" })
-        Assert.True(Eventually(() => Acl(Path.Combine(Product, granted)).Contains("user:aspnet:rwx")), granted);
+        Assert.Contains("user:aspnet:rwx", Acl(Path.Combine(Product, granted)));
       Assert.Equal(new[] { Message }, Entries());
     }
 
