@@ -68,7 +68,7 @@ namespace GuidedTour2.Setup.PostInstall
         psieStartInfo.FileName = ieDir + "iexplore.exe";
         psieStartInfo.Arguments = "\"" + readme + "read_me_get_started.htm\"";
         psieStartInfo.UseShellExecute = true;
-        Process psieprocess = Process.Start(psieStartInfo);
+        Process.Start(psieStartInfo);
 
         // set up database folder permission
         ProcessStartInfo cacls1 = new ProcessStartInfo();
