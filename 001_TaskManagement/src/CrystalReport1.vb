@@ -140,10 +140,7 @@ Public Class CachedCrystalReport1
 	''' Returns Nothing, so no custom cache key is supplied for any request.
 	''' </summary>
 	Public Overridable Function GetCustomizedCacheKey(ByVal request As RequestContext) As String Implements ICachedReport.GetCustomizedCacheKey
-		Dim key As String
-		key = Nothing
-
-		Return key
+		Return Nothing
 	End Function
 
 End Class
